@@ -1,0 +1,277 @@
+Imports C1.Win.C1FlexGrid
+Imports extLengowProcess
+Imports Syvoza.slCommun
+Imports Syvoza.slTools
+
+''' <summary>
+''' Back-office screen for marketplace orders over a date range. Each action button works on the
+''' ticked rows, except delivery preparation, which reads the database directly.
+''' </summary>
+Public Class frmLengowCmd
+    Inherits Syvoza.slBaseGrid.frmBaseRech
+
+
+    ''' <summary>
+    ''' Column order must match colDef and the literal indexes used in FillGrid: 0 selection, 1
+    ''' ticket id, 2 date, 3 status name, 4 market status text, 5 marketplace, 6 order id, 7 amount.
+    ''' </summary>
+    Private myColList As New List(Of cGridColDesc)(New cGridColDesc() _
+                            {New cGridColDesc("Sel", cGridColDesc.gridColType.boolean, 4),
+                                New cGridColDesc("idTicket", cGridColDesc.gridColType.hidden, 1),
+                                New cGridColDesc("Date", cGridColDesc.gridColType.C1date),
+                                New cGridColDesc("Statut Syvoza", cGridColDesc.gridColType.twips),
+                                New cGridColDesc("Statut Market", cGridColDesc.gridColType.twips),
+                                New cGridColDesc("Marketplace", cGridColDesc.gridColType.twips),
+                                New cGridColDesc("id cmd", cGridColDesc.gridColType.twips),
+                                New cGridColDesc("Montant", cGridColDesc.gridColType.montant, 2)})
+
+    Public Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+        Me.fgAllowEdit = True
+        ColList = myColList
+
+        ' Méthode d'autoredimentionnement
+        Me.szDialog.AutoSizeMode = C1.Win.C1Sizer.AutoSizeEnum.Grid
+    End Sub
+
+    '==========================================================================================
+    Enum colDef
+        selection = 0
+        id = 1
+        dateTicket
+        status
+        statusStr
+        marketplace
+        cmdId
+        montant
+        lastCol
+    End Enum
+
+    '==========================================================================================
+    Protected Overrides Function FillGrid() As Integer
+        BeginDatabaseSearch()
+
+
+        EndDatabaseSearch()
+
+        Using ctx As New dcLengowDataContext(extLengowProcess.defs.cxString)
+            ' Both ends of the period are inclusive.
+            Dim query = From ti In ctx.MS_TicketCmdInfos Join t In ctx.Tickets On ti.idTicket Equals t.id _
+                        Where t.Caisse.date >= ucDatesN.StartDate And t.Caisse.date <= ucDatesN.EndDate
+
+            ' Status 3 is the same "to deliver" state that GenerateDeliveryOrder picks up.
+            If chkToDeliver.Checked Then
+                query = From r In query
+                        Where r.ti.status = 3
+            End If
+
+            query = From f In query
+                    Order By f.ti.marketplace
+
+            ' Cells are filled by literal index, so Item(3) holds the internal status name and
+            ' Item(4) the raw market status string.
+            For Each r In query
+                Dim row As Row = fgResult.Rows.Add()
+                row.Item(0) = False
+                row.Item(1) = r.t.id
+                row.Item(6) = r.ti.cmdId
+                row.Item(2) = r.t.Caisse.date
+                row.Item(5) = extLengowProcess.defs.Markets(CType(r.ti.marketplace, extLengowProcess.defs.MarketEnum)).marketName
+                row.Item(7) = r.t.montant
+                row.Item(3) = (CType(r.ti.status, extLengowProcess.defs.StatusEnum)).ToString
+                row.Item(4) = r.ti.statusStr
+            Next
+
+            ' Count() sends a separate COUNT query to the database rather than counting the rows
+            ' added above.
+            Return query.Count()
+        End Using
+    End Function
+    '==========================================================================================
+    Private Sub GenerateDeliveryOrder()
+        Using ctx As New dcLengowDataContext(extLengowProcess.defs.cxString)
+
+            ' Ignores the checkbox and the ticked rows, as the button tooltip says: every status-3
+            ' order in the period goes into the file.
+            Dim query = From ti In ctx.MS_TicketCmdInfos Join t In ctx.Tickets On ti.idTicket Equals t.id
+                        Where t.Caisse.date >= ucDatesN.StartDate And t.Caisse.date <= ucDatesN.EndDate _
+                            And ti.status = 3 _
+                        Order By ti.cmdId
+
+            Using msg As New frmExtendedMessage
+                msg.AddLineFormat("{0:f}", Now)
+                msg.AddLine("Commandes à préparer:", frmExtendedMessage.MessageLevel.Success)
+                msg.AddLine()
+                For Each cmd In query
+                    msg.AddLineFormat("Commande " & cmd.ti.cmdId)
+                    For Each l In cmd.t.TicketLignes
+                        ' Ticket lines without an article are left out of the file.
+                        If Not l.Article Is Nothing Then
+                            msg.AddLineFormat("   {0} pièce(s):  {1} / {2} / {3}. (code {4})", l.quantite, l.Article.Model.nom, l.Article.couleur.nom, l.Article.Taille.nom, l.idArticle)
+                        End If
+                    Next
+                    msg.AddLine()
+                    msg.AddLine("--------------------------------------------------------", frmExtendedMessage.MessageLevel.Success)
+                    msg.AddLine()
+                    ' Moving to 6 stops the order from being listed again on the next run.
+                    ' CancelSelectedShipment only accepts orders in this state.
+                    cmd.ti.status = 6
+                Next
+
+                ' Statuses are committed before the file is written, so a failure saving the file
+                ' still leaves these orders at 6.
+                ctx.SubmitChanges()
+
+                ' The file name is stamped to the second, so two runs within the same second
+                ' target the same file.
+                Dim nf As String = String.Format(Application.StartupPath & "\Lengow\DeliverLengow_{0:yyyyMMdd_HHmmss}.txt", Now)
+                msg.SaveMessageToFile(nf)
+
+                SyvozaMessage.Show("Le fichier " & nf & " est prêt à être envoyé.", "Préparation livraison")
+            End Using
+        End Using
+    End Sub
+    '==========================================================================================
+    Private Sub CancelSelectedShipment()
+        Using msg As New frmExtendedMessage
+
+            Using ctx As New dcLengowDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
+
+                For r As Integer = Me.firstDataRow To Me.lastDataRow
+                    If CType(fgResult.Item(r, 0), Boolean) Then
+
+                        Dim l_cmdId = CType(fgResult.Item(r, colDef.cmdId), String)
+                        Dim f = ctx.MS_TicketCmdInfos.FirstOrDefault(Function(ti) ti.cmdId = l_cmdId)
+
+                        If f.status = 6 Then
+                            If cStatusMgr.ChangeInternalStatus(l_cmdId, extLengowProcess.defs.StatusEnum.DeliveryCanceled, Nothing) Then
+                                msg.AddLineFormat("   Mise à jour du statut Syvoza de la commande {0}: {1}", f.cmdId, f.status.ToString)
+                            Else
+                                msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Erreur de mise à jour du statut Syvoza de la commande {0}", f.cmdId)
+                                ' If the internal status cannot change, the ticket and stock are
+                                ' left untouched.
+                                Continue For
+                            End If
+
+                            Dim t = f.Ticket
+                            ' Bit 2 of optionTicket marks a cancelled ticket. An already flagged
+                            ' ticket does not have its stock put back a second time.
+                            If (t.optionTicket And 2) <> 0 Then
+                                msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Le ticket est déjà annulé dans le système pour la commande {0}", f.cmdId)
+                            Else
+                                t.optionTicket = 2
+
+                                Try
+                                    ' This call runs right away, before SubmitChanges. A failure
+                                    ' is only reported, and the cancel flag set above is still
+                                    ' submitted.
+                                    ctx.UpdateStockFromTicket(t.id, True, 0)
+                                Catch ex As Exception
+                                    msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Les stocks ne sont pas à jour pour la commande {0}: {1}", f.cmdId, ex.Message)
+                                End Try
+                            End If
+                        Else
+                            msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   La commande {0} a le status {1} et ne peut pas être annulée à ce stade", f.cmdId, f.status.ToString)
+                        End If
+
+                    End If
+                Next
+
+                ' Every change for the ticked rows is sent in this one submit after the loop.
+                ctx.SubmitChanges()
+            End Using
+            ' The report opens only when at least one line was logged.
+            If msg.HasMessage() Then
+                msg.ShowDialog("Rapport d'annulations de livraisons", "")
+            End If
+        End Using
+    End Sub
+
+    '==========================================================================================
+    Private Sub RefundSelection()
+        Dim message As String = ""
+        Using msg As New frmExtendedMessage
+
+            Using ctx As New dcLengowDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
+
+                For row As Integer = Me.firstDataRow To Me.lastDataRow
+                    If CType(fgResult.Item(row, 0), Boolean) Then
+
+                        Dim l_cmdId = CType(fgResult.Item(row, colDef.cmdId), String)
+                        Dim f = ctx.MS_TicketCmdInfos.FirstOrDefault(Function(ti) ti.cmdId = l_cmdId)
+
+                        ' Only orders in status 7 can be refunded.
+                        If f.status = 7 Then
+                            ' Status 11 is set before ChangeMarketStatus receives the record. It
+                            ' is submitted whatever that call returns.
+                            f.status = 11
+                            If cStatusMgr.ChangeMarketStatus(f, message) Then
+                                msg.AddLineFormat("   Mise à jour du statut Lengow de la commande {0}: {1}", f.cmdId, message)
+                            Else
+                                msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Erreur de mise à jour du statut Lengow de la commande {0}: {1}", f.cmdId, message)
+                            End If
+                        Else
+                            msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   La commande {0} a le statut {1} et ne peut être remboursée.", f.cmdId, f.status.ToString)
+                        End If
+
+                    End If
+                Next
+
+                ctx.SubmitChanges()
+            End Using
+            If msg.HasMessage() Then
+                msg.ShowDialog("Rapport de remboursement", "")
+            End If
+        End Using
+    End Sub
+
+    '==========================================================================================
+    Private Sub DeleteSelectedCommands()
+        Using msg As New frmExtendedMessage
+
+            Using ctx As New dcLengowDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
+
+                For row As Integer = Me.firstDataRow To Me.lastDataRow
+                    If CType(fgResult.Item(row, 0), Boolean) Then
+
+                        Dim l_cmdId = CType(fgResult.Item(row, colDef.cmdId), String)
+                        Dim f = ctx.MS_TicketCmdInfos.FirstOrDefault(Function(ti) ti.cmdId = l_cmdId)
+
+                        ' An order is removed only when no till ticket exists for it. Orders that
+                        ' have a ticket are reported instead.
+                        If Not ctx.Tickets.Any(Function(t) t.id = f.idTicket) Then
+                            ctx.MS_TicketCmdInfos.DeleteOnSubmit(f)
+                        Else
+                            msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Erreur d'effacement de la commande {0}. Un ticket de caisse existe pour cette commande.", f.cmdId)
+                        End If
+
+                    End If
+                Next
+
+                ctx.SubmitChanges()
+            End Using
+            If msg.HasMessage() Then
+                msg.ShowDialog("Rapport d'effacement", "")
+            End If
+        End Using
+    End Sub
+    '==========================================================================================
+    Private Sub btRemb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRemb.Click
+        RefundSelection()
+    End Sub
+
+    Private Sub btCancelShip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btCancelShip.Click
+        CancelSelectedShipment()
+    End Sub
+
+    Private Sub btPrepareShip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btPrepareShip.Click
+        GenerateDeliveryOrder()
+    End Sub
+
+    Private Sub btDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDelete.Click
+        DeleteSelectedCommands()
+    End Sub
+End Class
