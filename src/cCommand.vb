@@ -8,7 +8,7 @@ Public Class cCommand
 
         ' Only the date part of each bound is sent, so any time of day in startDate or endDate is
         ' ignored.
-        Dim jalvizoUrl As String = String.Format("https://api.lengow.com/{0:yyyy-MM-dd}/{1:yyyy-MM-dd}/{2}/orders/commands/", _
+        Dim jalvizoUrl As String = String.Format(LengowUrl & "/{0:yyyy-MM-dd}/{1:yyyy-MM-dd}/{2}/orders/commands/", _
                                              startDate, endDate, 2955)
         Dim frm As New Syvoza.slTools.frmExtendedMessage
         frm.Title = "Compte rendu de réception de commande"

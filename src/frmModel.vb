@@ -44,6 +44,29 @@ Public Class frmModel
   End Sub
 
   ''' <summary>
+  ''' Lists the models of the ticked category and supplier, then loads the first row's record.
+  ''' </summary>
+  Private Sub btFilterModel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Dim modQuery = From m In db.Models
+                   Join c In db.Categories On m.idCateg Equals c.id
+                   Join sc In db.Categories On m.idSCateg Equals sc.id
+                   Join f In db.FournMags On m.idFourn Equals f.id
+                   Where (Not Me.chkCateg.Checked OrElse m.idCateg = CInt(Me.cbCateg.SelectedValue)) AndAlso
+                         (Not Me.chkFourn.Checked OrElse m.idFourn = CInt(Me.cbFourn.SelectedValue))
+                   Order By m.nom
+                   Select New With {.idMod = m.id, .fourn = f.raison_sociale, .cat = c.nom, .scat = sc.nom, .model = m.nom}
+
+    Me.isInitialized = False
+    Me.ModelBindingSource.DataSource = modQuery.ToList()
+    Me.currentRow = -1
+    Me.isInitialized = True
+
+    If Me.ModelDataGridView.Rows.Count > 0 Then
+      Me.ModelDataGridView_RowEnter(Me.ModelDataGridView, New System.Windows.Forms.DataGridViewCellEventArgs(0, 0))
+    End If
+  End Sub
+
+  ''' <summary>
   ''' The button's DialogResult closes the dialog after this handler, so this is the last save.
   ''' </summary>
   Private Sub btOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btOk.Click

@@ -1,0 +1,96 @@
+Imports System.Net
+
+''' <summary>
+''' Translates the marketplaces' statuses into internal ones, keeps the internal status of the
+''' orders and sends each order's action to the Lengow service.
+''' </summary>
+Public Class cStatusMgr
+
+    ' PriceMinister and Rakuten orders must be accepted first; the others come accepted.
+    Private Shared ReadOnly acceptFirst As New Dictionary(Of String, defs.StatusEnum) From {
+        {"new", defs.StatusEnum.WaitingShipping},
+        {"accepted", defs.StatusEnum.Delivery},
+        {"preorder", defs.StatusEnum.InFutureDelivery},
+        {"shipped", defs.StatusEnum.ChangeStatusOnly},
+        {"refunded", defs.StatusEnum.ChangeStatusOnly},
+        {"refused", defs.StatusEnum.Canceled},
+        {"canceled", defs.StatusEnum.Canceled}}
+    Private Shared ReadOnly acceptedAlready As New Dictionary(Of String, defs.StatusEnum) From {
+        {"waiting_shipping", defs.StatusEnum.WaitingShipping},
+        {"accepted", defs.StatusEnum.Delivery},
+        {"preorder", defs.StatusEnum.InFutureDelivery},
+        {"shipped", defs.StatusEnum.ChangeStatusOnly},
+        {"refunded", defs.StatusEnum.ChangeStatusOnly},
+        {"canceled", defs.StatusEnum.Canceled}}
+
+    Public Shared Function GetSatus(ByVal statusStr As String, ByVal marketId As defs.MarketEnum) As defs.StatusEnum
+        Dim statuses As Dictionary(Of String, defs.StatusEnum)
+        Select Case marketId
+            Case defs.MarketEnum.PriceMinister, defs.MarketEnum.Rakuten
+                statuses = acceptFirst
+            Case defs.MarketEnum.Amazon, defs.MarketEnum.Cdiscount, defs.MarketEnum.Fnac
+                statuses = acceptedAlready
+            Case Else
+                Return defs.StatusEnum.InvalidMarketId
+        End Select
+        Dim status As defs.StatusEnum
+        If Not statuses.TryGetValue(statusStr.ToLower, status) Then Return defs.StatusEnum.InvalidMarketStatus
+        Return status
+    End Function
+
+    ''' <summary>
+    ''' ChangeStatusOnly keeps the internal status and Nothing keeps the text; False when the order
+    ''' is unknown.
+    ''' </summary>
+    Public Shared Function ChangeInternalStatus(ByVal cmdId As String, ByVal newStatus As defs.StatusEnum, ByVal statusStr As String) As Boolean
+        Using dc As New dcLengowDataContext(defs.cxString)
+            Dim info As MS_TicketCmdInfo = dc.MS_TicketCmdInfos.FirstOrDefault(Function(f) f.cmdId = cmdId)
+            If info Is Nothing Then Return False
+            If newStatus <> defs.StatusEnum.ChangeStatusOnly Then info.status = newStatus
+            If statusStr IsNot Nothing Then info.statusStr = statusStr
+            dc.SubmitChanges()
+        End Using
+        Return True
+    End Function
+
+    Public Shared Function RejectCmd(ByVal mktInfo As defs.cMarketInfo, ByVal idFlux As String, ByVal cmdId As String, ByRef msg As String) As Boolean
+        Return SendAction(mktInfo.marketName, idFlux, cmdId, "refuse", Nothing, msg)
+    End Function
+
+    ''' <summary>
+    ''' Sends the action that the order's internal status calls for; msg receives the answer.
+    ''' </summary>
+    Public Shared Function ChangeMarketStatus(ByVal info As MS_TicketCmdInfo, ByRef msg As String) As Boolean
+        Dim action As String
+        Select Case CType(info.status, defs.StatusEnum)
+            Case defs.StatusEnum.CmdLivrEnAttente, defs.StatusEnum.LivraisonProgramme
+                action = "accept"
+            Case defs.StatusEnum.ExpeditionConfirmee
+                action = "ship"
+            Case defs.StatusEnum.Canceled
+                action = "cancel"
+            Case defs.StatusEnum.RemboursementDemande
+                action = "refund"
+            Case defs.StatusEnum.Rejetée
+                action = "refuse"
+            Case Else
+                msg = String.Format("Aucune action Lengow pour le statut {0}", CType(info.status, defs.StatusEnum))
+                Return False
+        End Select
+        Return SendAction(defs.Markets(CType(info.marketplace, defs.MarketEnum)).marketName, info.idFlux, info.cmdId, action, info.tracking, msg)
+    End Function
+
+    Private Shared Function SendAction(ByVal market As String, ByVal idFlux As String, ByVal cmdId As String, ByVal action As String, ByVal tracking As String, ByRef msg As String) As Boolean
+        Dim url As String = String.Format("{0}/{1}/{2}/{3}/{4}/", defs.LengowUrl, Uri.EscapeDataString(idFlux), market, Uri.EscapeDataString(cmdId), action)
+        If Not String.IsNullOrEmpty(tracking) Then url &= "?tracking=" & Uri.EscapeDataString(tracking)
+        Try
+            Using wc As New WebClient With {.Encoding = Text.Encoding.UTF8}
+                msg = wc.DownloadString(url)
+            End Using
+            Return True
+        Catch ex As WebException
+            msg = ex.Message
+            Return False
+        End Try
+    End Function
+End Class
