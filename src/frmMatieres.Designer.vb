@@ -43,10 +43,10 @@
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.MatiereDataGridView.AutoGenerateColumns = False
-        Me.MatiereDataGridView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.MatiereDataGridView.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         Me.MatiereDataGridView.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
         Me.MatiereDataGridView.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.id, Me.Matiere})
+        Me.MatiereDataGridView.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.MatiereDataGridView.DataSource = Me.MatiereBindingSource
         Me.MatiereDataGridView.Location = New System.Drawing.Point(12, 12)
         Me.MatiereDataGridView.Name = "MatiereDataGridView"
