@@ -57,7 +57,9 @@ Public Class frmModel
                    Select New With {.idMod = m.id, .fourn = f.raison_sociale, .cat = c.nom, .scat = sc.nom, .model = m.nom}
 
     Me.isInitialized = False
+    Me.ModelDataGridView.DataSource = Nothing
     Me.ModelBindingSource.DataSource = modQuery.ToList()
+    Me.ModelDataGridView.DataSource = Me.ModelBindingSource
     Me.currentRow = -1
     Me.isInitialized = True
 
