@@ -21,6 +21,7 @@ Public Class cStatusMgr
         {"preorder", defs.StatusEnum.InFutureDelivery},
         {"shipped", defs.StatusEnum.ChangeStatusOnly},
         {"refunded", defs.StatusEnum.ChangeStatusOnly},
+        {"refused", defs.StatusEnum.Canceled},
         {"canceled", defs.StatusEnum.Canceled}}
 
     Public Shared Function GetSatus(ByVal statusStr As String, ByVal marketId As defs.MarketEnum) As defs.StatusEnum

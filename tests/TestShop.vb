@@ -16,6 +16,18 @@ Public MustInherit Class TestShop
         frmDetail.InitModule()
     End Sub
 
+    ''' <summary>
+    ''' Starts the Lengow stand-in of the tests' .config on a copy of the example orders file.
+    ''' </summary>
+    Protected Function StartLengow(ByRef ordersFile As String) As LengowServer.cLengowServer
+        ordersFile = IO.Path.ChangeExtension(dbFile, ".xml")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "orders.xml"), ordersFile)
+        Dim server As New LengowServer.cLengowServer(ordersFile, New Uri(defs.LengowUrl).Port)
+        Dim serving As New Threading.Thread(AddressOf server.Serve) With {.IsBackground = True}
+        serving.Start()
+        Return server
+    End Function
+
     Protected Function Scalar(ByVal sql As String) As Object
         Using cnn As New SqliteConnection("Data Source=" & dbFile & ";Version=3"), cmd As New SqliteCommand(sql, cnn)
             cnn.Open()
