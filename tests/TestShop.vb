@@ -48,7 +48,7 @@ Public MustInherit Class TestShop
         Using timer As New Timer With {.Interval = 200}
             AddHandler timer.Tick, Sub()
                                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                           Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault()
+                                           Dim box = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                                            If fileName IsNot Nothing AndAlso box IsNot Nothing Then
                                                box.Text = fileName
                                                CType(f.AcceptButton, Button).PerformClick()

@@ -32,9 +32,12 @@ Public Class SqlCeConnection
         Me.ConnectionString = connectionString
     End Sub
 
+    ''' <summary>
+    ''' SQLite lets one connection read several results at once, which LINQ to SQL reads here.
+    ''' </summary>
     Public Overrides Property ConnectionString As String
         Get
-            Return cxString
+            Return cxString & ";MultipleActiveResultSets=True"
         End Get
         Set(ByVal value As String)
             cxString = value
