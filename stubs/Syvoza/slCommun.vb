@@ -12,13 +12,13 @@ Namespace slCommun
         End Sub
 
         Public Function StartDate() As Date
-            Return dtStart.Value
+            Return dtStart.Value.Date
         End Function
         Public Sub StartDate(ByVal value As Date)
             dtStart.Value = value
         End Sub
         Public Function EndDate() As Date
-            Return dtEnd.Value
+            Return dtEnd.Value.Date
         End Function
         Public Sub EndDate(ByVal value As Date)
             dtEnd.Value = value

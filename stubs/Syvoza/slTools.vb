@@ -34,7 +34,11 @@ Namespace slTools
         Public Sub New()
             Size = New Size(700, 500)
             StartPosition = FormStartPosition.CenterParent
+            Dim btClose As New Button With {.Text = "Fermer", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
             Controls.Add(txt)
+            Controls.Add(btClose)
+            AcceptButton = btClose
+            CancelButton = btClose
         End Sub
 
         Public Property Title As String
