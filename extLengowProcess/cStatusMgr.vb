@@ -6,17 +6,7 @@ Imports System.Net
 ''' </summary>
 Public Class cStatusMgr
 
-    ' PriceMinister and Rakuten orders must be accepted first; the others come accepted.
-    Private Shared ReadOnly acceptFirst As New Dictionary(Of String, defs.StatusEnum) From {
-        {"new", defs.StatusEnum.WaitingShipping},
-        {"accepted", defs.StatusEnum.Delivery},
-        {"preorder", defs.StatusEnum.InFutureDelivery},
-        {"shipped", defs.StatusEnum.ChangeStatusOnly},
-        {"refunded", defs.StatusEnum.ChangeStatusOnly},
-        {"refused", defs.StatusEnum.Canceled},
-        {"canceled", defs.StatusEnum.Canceled}}
-    Private Shared ReadOnly acceptedAlready As New Dictionary(Of String, defs.StatusEnum) From {
-        {"waiting_shipping", defs.StatusEnum.WaitingShipping},
+    Private Shared ReadOnly statuses As New Dictionary(Of String, defs.StatusEnum) From {
         {"accepted", defs.StatusEnum.Delivery},
         {"preorder", defs.StatusEnum.InFutureDelivery},
         {"shipped", defs.StatusEnum.ChangeStatusOnly},
@@ -24,16 +14,21 @@ Public Class cStatusMgr
         {"refused", defs.StatusEnum.Canceled},
         {"canceled", defs.StatusEnum.Canceled}}
 
+    ''' <summary>
+    ''' A new sale is "new" on PriceMinister and Rakuten, whose orders must be accepted first, and
+    ''' "waiting_shipping" on the others.
+    ''' </summary>
     Public Shared Function GetSatus(ByVal statusStr As String, ByVal marketId As defs.MarketEnum) As defs.StatusEnum
-        Dim statuses As Dictionary(Of String, defs.StatusEnum)
+        Dim newSale As String
         Select Case marketId
             Case defs.MarketEnum.PriceMinister, defs.MarketEnum.Rakuten
-                statuses = acceptFirst
+                newSale = "new"
             Case defs.MarketEnum.Amazon, defs.MarketEnum.Cdiscount, defs.MarketEnum.Fnac
-                statuses = acceptedAlready
+                newSale = "waiting_shipping"
             Case Else
                 Return defs.StatusEnum.InvalidMarketId
         End Select
+        If statusStr.ToLower = newSale Then Return defs.StatusEnum.WaitingShipping
         Dim status As defs.StatusEnum
         If Not statuses.TryGetValue(statusStr.ToLower, status) Then Return defs.StatusEnum.InvalidMarketStatus
         Return status
