@@ -12,12 +12,6 @@ Public NotInheritable Class SqlCeProviderFactory
     Public Overrides Function CreateConnection() As DbConnection
         Return New SqlCeConnection()
     End Function
-    Public Overrides Function CreateCommand() As DbCommand
-        Return New SqlCeCommand()
-    End Function
-    Public Overrides Function CreateParameter() As DbParameter
-        Return New SqliteParameter()
-    End Function
 End Class
 
 Public Class SqlCeConnection
@@ -25,12 +19,6 @@ Public Class SqlCeConnection
 
     Friend ReadOnly Inner As New SqliteConnection()
     Private cxString As String
-
-    Public Sub New()
-    End Sub
-    Public Sub New(ByVal connectionString As String)
-        Me.ConnectionString = connectionString
-    End Sub
 
     ''' <summary>
     ''' SQLite lets one connection read several results at once, which LINQ to SQL reads here.
