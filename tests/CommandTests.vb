@@ -22,7 +22,7 @@ Public Class CommandTests
             Dim amz As String = "(SELECT idTicket FROM MS_TicketCmdInfo WHERE cmdId = 'AMZ-1001')"
             Assert.Equal("1001x1 26759x1", Scalar("SELECT group_concat(idArticle || 'x' || quantite, ' ') FROM TicketLigne WHERE idTicket = " & amz))
             Assert.Equal(54.8, Scalar("SELECT montant FROM TicketReglement WHERE idTicket = " & amz))
-            Assert.Equal("4 0", Scalar("SELECT group_concat(quantite, ' ') FROM StockMag WHERE idMag = 48 AND idArt IN (1001, 1003)"))
+            Assert.Equal({4L, 0L}, {Stock(48, 1001), Stock(48, 1003)})
             Assert.NotEmpty(IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "Lengow"), "Commandes_*.log"))
 
             Assert.Contains("0 commandes traitées", receive())
@@ -34,7 +34,7 @@ Public Class CommandTests
             doc.Save(ordersFile)
             Assert.Contains("Commande annulée", receive())
             Assert.Equal(2L, Scalar("SELECT optionTicket FROM Ticket WHERE id = " & amz))
-            Assert.Equal(5L, Scalar("SELECT quantite FROM StockMag WHERE idMag = 48 AND idArt = 1001"))
+            Assert.Equal(5L, Stock(48, 1001))
         Finally
             server.Stop()
         End Try

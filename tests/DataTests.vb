@@ -16,10 +16,6 @@ Public Class DataTests
         End Using
     End Sub
 
-    Private Function Stock(ByVal idMag As Integer, ByVal idArt As Integer) As Long
-        Return CLng(Scalar(String.Format("SELECT quantite FROM StockMag WHERE idMag = {0} AND idArt = {1}", idMag, idArt)))
-    End Function
-
     <Fact>
     Public Sub A_sale_takes_its_lines_from_the_stock_and_its_cancel_puts_them_back()
         Dim id As Integer

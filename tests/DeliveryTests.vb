@@ -71,7 +71,7 @@ Public Class DeliveryTests
         Assert.Contains("La commande PM-2002 a le status 3 et ne peut pas être annulée", report)
         Assert.Equal({CLng(defs.StatusEnum.DeliveryCanceled), 3L}, {Field("AMZ-1001"), Field("PM-2002")})
         Assert.Equal(2L, Scalar("SELECT optionTicket FROM Ticket WHERE id = " & Field("AMZ-1001", "idTicket").ToString))
-        Assert.Equal(4L, Scalar("SELECT quantite FROM StockMag WHERE idMag = 48 AND idArt = 1001"))
+        Assert.Equal(4L, Stock(48, 1001))
     End Sub
 
     <Fact>

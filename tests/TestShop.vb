@@ -35,6 +35,10 @@ Public MustInherit Class TestShop
         End Using
     End Function
 
+    Protected Function Stock(ByVal idMag As Integer, ByVal idArt As Integer) As Long
+        Return CLng(Scalar(String.Format("SELECT quantite FROM StockMag WHERE idMag = {0} AND idArt = {1}", idMag, idArt)))
+    End Function
+
     Protected Function NewContext() As dcLengowDataContext
         Return New dcLengowDataContext(defs.cxString)
     End Function
