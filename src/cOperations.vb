@@ -21,7 +21,7 @@ Public Class cOperations
                 Return False
             End If
 
-            t.optionTicket = slBase.extDefs.cTicketBase.FDOC_ANNULE
+            t.optionTicket = t.optionTicket Or slBase.extDefs.cTicketBase.FDOC_ANNULE
             ' If the stock update throws, SubmitChanges is never reached, so this context saves
             ' neither the cancel flag nor the command status.
             Try

@@ -29,11 +29,12 @@ Public Class CommandTests
             Assert.Equal(2L, Scalar("SELECT COUNT(*) FROM Ticket"))
             Assert.Equal(3L, Scalar("SELECT status FROM MS_TicketCmdInfo WHERE cmdId = 'PM-2002'"))
 
+            Scalar("UPDATE Ticket SET optionTicket = 4 WHERE id = " & amz)
             Dim doc = XDocument.Load(ordersFile)
             doc.Descendants("commande").First().SetElementValue("status", "canceled")
             doc.Save(ordersFile)
             Assert.Contains("Commande annulée", receive())
-            Assert.Equal(2L, Scalar("SELECT optionTicket FROM Ticket WHERE id = " & amz))
+            Assert.Equal(6L, Scalar("SELECT optionTicket FROM Ticket WHERE id = " & amz))
             Assert.Equal(5L, Stock(48, 1001))
         Finally
             server.Stop()
