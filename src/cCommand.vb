@@ -136,7 +136,7 @@ Public Class cCommand
                     'Create ticket
                     Dim newTicket As New Ticket With {
                         .Caisse = caisseJour,
-                        .heure = Now.Date.Add(CDate(ele.Elements("com_purchase_heure").Value).TimeOfDay),
+                        .heure = dateAchat.Date.Add(CDate(ele.Elements("com_purchase_heure").Value).TimeOfDay),
                         .montant = GetDec(ele.Elements("com_montant_commande").Value),
                         .idVendeur = 0,
                         .optionTicket = 0,
