@@ -121,14 +121,14 @@ Public Class frmLengowCmd
                     cmd.ti.status = 6
                 Next
 
-                ' Statuses are committed before the file is written, so a failure saving the file
-                ' still leaves these orders at 6.
-                ctx.SubmitChanges()
-
                 ' The file name is stamped to the second, so two runs within the same second
                 ' target the same file.
                 Dim nf As String = String.Format(Application.StartupPath & "\Lengow\DeliverLengow_{0:yyyyMMdd_HHmmss}.txt", Now)
                 msg.SaveMessageToFile(nf)
+
+                ' Statuses are committed only once the file is written, so a failure saving the
+                ' file leaves these orders at 3, to be prepared again.
+                ctx.SubmitChanges()
 
                 SyvozaMessage.Show("Le fichier " & nf & " est prêt à être envoyé.", "Préparation livraison")
             End Using

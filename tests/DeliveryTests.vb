@@ -50,6 +50,11 @@ Public Class DeliveryTests
         Dim listed As Integer
         Visualise(False, {}, Nothing, listed)
         Assert.Equal(3, listed)
+        Dim folder As String = IO.Path.Combine(Application.StartupPath, "Lengow")
+        IO.Directory.Delete(folder, True)
+        Assert.ThrowsAny(Of Exception)(Function() Visualise(True, {}, Function(f) f.btPrepareShip))
+        IO.Directory.CreateDirectory(folder)
+        Assert.Equal({3L, 3L}, {Field("AMZ-1001"), Field("PM-2002")})
         Visualise(True, {}, Function(f) f.btPrepareShip, listed)
         Assert.Equal(2, listed)
 
