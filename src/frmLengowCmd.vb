@@ -162,15 +162,17 @@ Public Class frmLengowCmd
                             If (t.optionTicket And 2) <> 0 Then
                                 msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Le ticket est déjà annulé dans le système pour la commande {0}", f.cmdId)
                             Else
-                                t.optionTicket = 2
+                                t.optionTicket = t.optionTicket Or 2
 
                                 Try
-                                    ' This call runs right away, before SubmitChanges. A failure
-                                    ' is only reported, and the cancel flag set above is still
-                                    ' submitted.
+                                    ' This call runs right away, before SubmitChanges. On a failure
+                                    ' the cancel flag and the status go back, so the cancel can be
+                                    ' tried again.
                                     ctx.UpdateStockFromTicket(t.id, True, 0)
                                 Catch ex As Exception
                                     msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Les stocks ne sont pas à jour pour la commande {0}: {1}", f.cmdId, ex.Message)
+                                    t.optionTicket = t.optionTicket And Not 2
+                                    cStatusMgr.ChangeInternalStatus(l_cmdId, extLengowProcess.defs.StatusEnum.LivraisonPreparee, Nothing)
                                 End Try
                             End If
                         Else

@@ -72,10 +72,18 @@ Public Class DeliveryTests
     Public Sub Annuler_vte_cancels_the_ticked_orders_prepared_for_delivery()
         Order("AMZ-1001", 6)
         Order("PM-2002", 3)
+        Dim idTicket As String = Field("AMZ-1001", "idTicket").ToString
+        Scalar("UPDATE Ticket SET optionTicket = 4 WHERE id = " & idTicket)
+        Scalar("CREATE TRIGGER stock_refused BEFORE UPDATE ON StockMag BEGIN SELECT RAISE(ABORT, 'stock refusé'); END")
+        Dim refused = Visualise(False, {"AMZ-1001"}, Function(f) f.btCancelShip).Single()
+        Assert.Contains("Les stocks ne sont pas à jour pour la commande AMZ-1001", refused)
+        Assert.Equal({6L, 4L, 3L}, {Field("AMZ-1001"), Scalar("SELECT optionTicket FROM Ticket WHERE id = " & idTicket), Stock(48, 1001)})
+        Scalar("DROP TRIGGER stock_refused")
+
         Dim report = Visualise(False, {"AMZ-1001", "PM-2002"}, Function(f) f.btCancelShip).Single()
         Assert.Contains("La commande PM-2002 a le status 3 et ne peut pas être annulée", report)
         Assert.Equal({CLng(defs.StatusEnum.DeliveryCanceled), 3L}, {Field("AMZ-1001"), Field("PM-2002")})
-        Assert.Equal(2L, Scalar("SELECT optionTicket FROM Ticket WHERE id = " & Field("AMZ-1001", "idTicket").ToString))
+        Assert.Equal(6L, Scalar("SELECT optionTicket FROM Ticket WHERE id = " & idTicket))
         Assert.Equal(4L, Stock(48, 1001))
     End Sub
 
