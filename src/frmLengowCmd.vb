@@ -148,7 +148,7 @@ Public Class frmLengowCmd
 
                         If f.status = 6 Then
                             If cStatusMgr.ChangeInternalStatus(l_cmdId, extLengowProcess.defs.StatusEnum.DeliveryCanceled, Nothing) Then
-                                msg.AddLineFormat("   Mise à jour du statut Syvoza de la commande {0}: {1}", f.cmdId, f.status.ToString)
+                                msg.AddLineFormat("   Mise à jour du statut Syvoza de la commande {0}: {1}", f.cmdId, CInt(extLengowProcess.defs.StatusEnum.DeliveryCanceled))
                             Else
                                 msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Erreur de mise à jour du statut Syvoza de la commande {0}", f.cmdId)
                                 ' If the internal status cannot change, the ticket and stock are
