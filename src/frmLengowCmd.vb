@@ -207,13 +207,14 @@ Public Class frmLengowCmd
 
                         ' Only orders in status 7 can be refunded.
                         If f.status = 7 Then
-                            ' Status 11 is set before ChangeMarketStatus receives the record. It
-                            ' is submitted whatever that call returns.
+                            ' Status 11 is set before ChangeMarketStatus receives the record, which
+                            ' sends the refund for it. It goes back to 7 when that call fails.
                             f.status = 11
                             If cStatusMgr.ChangeMarketStatus(f, message) Then
                                 msg.AddLineFormat("   Mise à jour du statut Lengow de la commande {0}: {1}", f.cmdId, message)
                             Else
                                 msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Erreur de mise à jour du statut Lengow de la commande {0}: {1}", f.cmdId, message)
+                                f.status = 7
                             End If
                         Else
                             msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   La commande {0} a le statut {1} et ne peut être remboursée.", f.cmdId, f.status.ToString)

@@ -91,10 +91,12 @@ Public Class DeliveryTests
     Public Sub Remboursement_sends_a_refund_for_the_ticked_shipped_orders()
         Order("AMZ-1001", 7)
         Order("PM-2002", 6)
-        Dim report = Visualise(False, {"AMZ-1001", "PM-2002"}, Function(f) f.btRemb).Single()
+        Order("AMZ-7007", 7)
+        Dim report = Visualise(False, {"AMZ-1001", "PM-2002", "AMZ-7007"}, Function(f) f.btRemb).Single()
         Assert.Contains("commande AMZ-1001: refund AMZ-1001: refunded", report)
         Assert.Contains("La commande PM-2002 a le statut 6 et ne peut être remboursée", report)
-        Assert.Equal({11L, 6L}, {Field("AMZ-1001"), Field("PM-2002")})
+        Assert.Contains("Erreur de mise à jour du statut Lengow de la commande AMZ-7007", report)
+        Assert.Equal({11L, 6L, 7L}, {Field("AMZ-1001"), Field("PM-2002"), Field("AMZ-7007")})
         Assert.Equal("refunded", XDocument.Load(ordersFile).Descendants("commande").First().Element("status").Value)
     End Sub
 
