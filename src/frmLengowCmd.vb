@@ -58,9 +58,12 @@ Public Class frmLengowCmd
         EndDatabaseSearch()
 
         Using ctx As New dcLengowDataContext(extLengowProcess.defs.cxString)
-            ' Both ends of the period are inclusive.
-            Dim query = From ti In ctx.MS_TicketCmdInfos Join t In ctx.Tickets On ti.idTicket Equals t.id _
-                        Where t.Caisse.date >= ucDatesN.StartDate And t.Caisse.date <= ucDatesN.EndDate
+            ' Both ends of the period are inclusive. An order whose ticket is gone is listed whatever
+            ' the period, with no date nor amount, so that Effacer can reach it.
+            Dim query = From ti In ctx.MS_TicketCmdInfos Group Join t In ctx.Tickets On ti.idTicket Equals t.id Into tickets = Group _
+                        From t In tickets.DefaultIfEmpty() _
+                        Where t Is Nothing OrElse (t.Caisse.date >= ucDatesN.StartDate And t.Caisse.date <= ucDatesN.EndDate) _
+                        Select ti, t
 
             ' Status 3 is the same "to deliver" state that GenerateDeliveryOrder picks up.
             If chkToDeliver.Checked Then
@@ -76,11 +79,11 @@ Public Class frmLengowCmd
             For Each r In query
                 Dim row As Row = fgResult.Rows.Add()
                 row.Item(0) = False
-                row.Item(1) = r.t.id
+                row.Item(1) = r.ti.idTicket
                 row.Item(6) = r.ti.cmdId
-                row.Item(2) = r.t.Caisse.date
+                row.Item(2) = r.t?.Caisse.date
                 row.Item(5) = extLengowProcess.defs.Markets(CType(r.ti.marketplace, extLengowProcess.defs.MarketEnum)).marketName
-                row.Item(7) = r.t.montant
+                row.Item(7) = r.t?.montant
                 row.Item(3) = (CType(r.ti.status, extLengowProcess.defs.StatusEnum)).ToString
                 row.Item(4) = r.ti.statusStr
             Next

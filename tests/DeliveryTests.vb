@@ -104,11 +104,8 @@ Public Class DeliveryTests
     Public Sub Effacer_deletes_only_the_ticked_orders_whose_ticket_is_gone()
         Order("AMZ-1001", 3)
         Order("PM-2002", 3)
-        Dim report = Visualise(False, {"AMZ-1001", "PM-2002"},
-                               Function(f)
-                                   Scalar("DELETE FROM Ticket WHERE id = " & Field("AMZ-1001", "idTicket").ToString)
-                                   Return f.btDelete
-                               End Function).Single()
+        Scalar("DELETE FROM Ticket WHERE id = " & Field("AMZ-1001", "idTicket").ToString)
+        Dim report = Visualise(False, {"AMZ-1001", "PM-2002"}, Function(f) f.btDelete).Single()
         Assert.Contains("Erreur d'effacement de la commande PM-2002", report)
         Assert.Equal({0L, 1L}, {Scalar("SELECT COUNT(*) FROM MS_TicketCmdInfo WHERE cmdId = 'AMZ-1001'"), Scalar("SELECT COUNT(*) FROM MS_TicketCmdInfo WHERE cmdId = 'PM-2002'")})
     End Sub
