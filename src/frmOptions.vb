@@ -23,7 +23,21 @@ Public Class frmOptions
     End Sub
 
     Private Sub btOk_Click(sender As Object, e As EventArgs) Handles btOk.Click
-        defs.gOpt.SetOption("Delais", CInt(tbDelais.Text).ToString)
+        ' The numbers are read before any option is set: one that can't be read changes no option
+        ' and keeps the dialog open.
+        Dim delais, secuStock As Integer
+        Dim poids As Decimal
+        Try
+            delais = CInt(tbDelais.Text)
+            poids = defs.GetDec(tbPoids.Text)
+            secuStock = CInt(tbSecuStocks.Text)
+        Catch ex As Exception
+            Syvoza.slTools.SyvozaMessage.Show("Le délai, le poids et la marge de sécurité des stocks doivent être des nombres.", "Options")
+            Me.DialogResult = DialogResult.None
+            Exit Sub
+        End Try
+
+        defs.gOpt.SetOption("Delais", delais.ToString)
         defs.gOpt.SetOption("Soldes", chkSoldes.Checked.ToString)
         defs.gOpt.SetOption("PromoTexte", tbPromoText.Text)
         ' Dates are stored as current-culture short date strings and read back with CDate, so
@@ -33,10 +47,8 @@ Public Class frmOptions
         defs.gOpt.SetOption("DescCodePromo", tbDescCode.Text)
         defs.gOpt.SetOption("CodePromo", tbCode.Text)
         defs.gOpt.SetOption("ShopInfo", tbInfoMag.Text)
-        defs.gOpt.SetOption("Poids", defs.GetDec(tbPoids.Text).ToString)
-        ' CInt throws on empty or non-numeric text. The options set above stay changed in memory,
-        ' but SaveData below is never reached.
-        defs.gOpt.SetOption("SecuriteStock", CInt(tbSecuStocks.Text).ToString)
+        defs.gOpt.SetOption("Poids", poids.ToString)
+        defs.gOpt.SetOption("SecuriteStock", secuStock.ToString)
 
         defs.gOpt.SetOption("Desc1", tbD1.Text)
         defs.gOpt.SetOption("Desc2", tbD2.Text)

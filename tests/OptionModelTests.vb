@@ -5,6 +5,15 @@ Public Class OptionModelTests
     Public Sub Options_saved_by_Valider_are_read_back_by_a_new_start()
         Using frm As New frmOptions
             frm.Show()
+            frm.tbInfoMag.Text = "Boutique du port"
+            frm.tbSecuStocks.Text = ""
+            Assert.StartsWith("Options", Answering(Sub() Click(frm.btOk)).Single())
+            Assert.Equal(DialogResult.None, frm.DialogResult)
+        End Using
+        Assert.Equal("", defs.gOpt.GetOption("ShopInfo"))
+
+        Using frm As New frmOptions
+            frm.Show()
             frm.tbDelais.Text = "48"
             frm.chkSoldes.Checked = True
             frm.dtpDateDeb.Value = New Date(2026, 6, 1)
