@@ -31,8 +31,8 @@ Public Class frmModel
     '// listes des matières
     Dim matQuery = (From m In db.MS_Matieres Order By m.matiere).ToDictionary(Function(f) f.id, Function(f) f.matiere).ToList()
 
-    ' Key 0 stands for no material; in SaveCurrentRow, key 0 with an empty description deletes the
-    ' existing record.
+    ' Key 0 stands for no material; in SaveCurrentRow, key 0 with an empty description means no
+    ' record: the existing one is deleted and none is created.
     matQuery.Insert(0, New KeyValuePair(Of Integer, String)(0, "<Aucun>"))
 
     Me.MatiereBindingSource.DataSource = matQuery
@@ -94,6 +94,8 @@ Public Class frmModel
     '// création
 
     If Me.currentMSModel Is Nothing Then
+
+      If (CInt(Me.cbMatiere.SelectedValue) = 0) AndAlso (Me.tbDesc.Text.Length = 0) Then Exit Sub
 
       Me.currentMSModel = New MS_Model() With {
         .idMod = Me.currentIdMod,

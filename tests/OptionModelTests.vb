@@ -76,6 +76,8 @@ Public Class OptionModelTests
             dc.SubmitChanges()
         End Using
 
+        EditFirstModel(0, "")
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM MS_Model"))
         EditFirstModel(laine.id, "Pure laine")
         Assert.Equal({CObj(laine.id), "Pure laine"}, EditFirstModel(laine.id, "Laine des Alpes"))
         Assert.Equal("Laine des Alpes", Scalar("SELECT description FROM MS_Model WHERE idMod = 3"))
