@@ -88,8 +88,8 @@ Public Class frmModel
   End Sub
 
   Private Sub SaveCurrentRow()
-    ' An empty grid has no selected model to save.
-    If Me.ModelDataGridView.Rows.Count = 0 Then Exit Sub
+    ' An empty grid, or a row whose record could not be loaded, has no model to save.
+    If Me.ModelDataGridView.Rows.Count = 0 OrElse Me.currentIdMod = -1 Then Exit Sub
 
     '// création
 
@@ -154,6 +154,8 @@ Public Class frmModel
       End If
 
     Catch ex As Exception
+      Me.currentIdMod = -1
+      Syvoza.slTools.SyvozaMessage.Show("Erreur de lecture du modèle: " & ex.Message, "Lengow")
       Exit Sub
     End Try
   End Sub

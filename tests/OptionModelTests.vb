@@ -81,6 +81,17 @@ Public Class OptionModelTests
         EditFirstModel(laine.id, "Pure laine")
         Assert.Equal({CObj(laine.id), "Pure laine"}, EditFirstModel(laine.id, "Laine des Alpes"))
         Assert.Equal("Laine des Alpes", Scalar("SELECT description FROM MS_Model WHERE idMod = 3"))
+
+        Using frm As New frmModel
+            frm.Show()
+            Click(frm.btFilterModel)
+            Scalar("ALTER TABLE MS_Model RENAME TO MS_Model_away")
+            Assert.StartsWith("Lengow", Answering(Sub() frm.ModelDataGridView.CurrentCell = frm.ModelDataGridView(0, 1)).Single())
+            Scalar("ALTER TABLE MS_Model_away RENAME TO MS_Model")
+            frm.tbDesc.Text = "Coton"
+            Click(frm.btOk)
+        End Using
+        Assert.Equal("Laine des Alpes", Scalar("SELECT group_concat(description) FROM MS_Model"))
         EditFirstModel(0, "")
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM MS_Model"))
     End Sub
