@@ -198,7 +198,6 @@ Partial Class frmOptions
         'btOk
         '
         Me.btOk.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btOk.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btOk.Location = New System.Drawing.Point(328, 466)
         Me.btOk.Name = "btOk"
         Me.btOk.Size = New System.Drawing.Size(74, 22)

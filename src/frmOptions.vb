@@ -24,7 +24,7 @@ Public Class frmOptions
 
     Private Sub btOk_Click(sender As Object, e As EventArgs) Handles btOk.Click
         ' The numbers are read before any option is set: one that can't be read changes no option
-        ' and keeps the dialog open.
+        ' and keeps the dialog open, which closes only once the options are saved.
         Dim delais, secuStock As Integer
         Dim poids As Decimal
         Try
@@ -33,7 +33,6 @@ Public Class frmOptions
             secuStock = CInt(tbSecuStocks.Text)
         Catch ex As Exception
             Syvoza.slTools.SyvozaMessage.Show("Le délai, le poids et la marge de sécurité des stocks doivent être des nombres.", "Options")
-            Me.DialogResult = DialogResult.None
             Exit Sub
         End Try
 
@@ -57,6 +56,7 @@ Public Class frmOptions
         defs.gOpt.SetOption("Desc5", tbD5.Text)
 
         defs.gOpt.SaveData()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
 End Class
