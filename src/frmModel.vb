@@ -91,11 +91,14 @@ Public Class frmModel
     ' An empty grid, or a row whose record could not be loaded, has no model to save.
     If Me.ModelDataGridView.Rows.Count = 0 OrElse Me.currentIdMod = -1 Then Exit Sub
 
+    ' No material and no description means no record.
+    Dim noRecord As Boolean = (CInt(Me.cbMatiere.SelectedValue) = 0) AndAlso (Me.tbDesc.Text.Length = 0)
+
     '// création
 
     If Me.currentMSModel Is Nothing Then
 
-      If (CInt(Me.cbMatiere.SelectedValue) = 0) AndAlso (Me.tbDesc.Text.Length = 0) Then Exit Sub
+      If noRecord Then Exit Sub
 
       Me.currentMSModel = New MS_Model() With {
         .idMod = Me.currentIdMod,
@@ -107,7 +110,7 @@ Public Class frmModel
 
       '// suppression
 
-    ElseIf (CInt(Me.cbMatiere.SelectedValue) = 0) AndAlso (Me.tbDesc.Text.Length = 0) Then
+    ElseIf noRecord Then
 
       Me.db.MS_Models.DeleteOnSubmit(Me.currentMSModel)
 
