@@ -18,7 +18,7 @@ Public Class cStatusMgr
     ''' A new sale is "new" on PriceMinister and Rakuten, whose orders must be accepted first, and
     ''' "waiting_shipping" on the others.
     ''' </summary>
-    Public Shared Function GetSatus(ByVal statusStr As String, ByVal marketId As defs.MarketEnum) As defs.StatusEnum
+    Public Shared Function GetStatus(ByVal statusStr As String, ByVal marketId As defs.MarketEnum) As defs.StatusEnum
         Dim newSale As String
         Select Case marketId
             Case defs.MarketEnum.PriceMinister, defs.MarketEnum.Rakuten

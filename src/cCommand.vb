@@ -56,7 +56,7 @@ Public Class cCommand
                         Continue For
                     End If
 
-                    Dim intStatus As StatusEnum = cStatusMgr.GetSatus(ele.Elements("status").Value, mktInfo.marketId)
+                    Dim intStatus As StatusEnum = cStatusMgr.GetStatus(ele.Elements("status").Value, mktInfo.marketId)
                     Dim newStatus As StatusEnum = intStatus
                     Dim currStatus As StatusEnum
                     ' InvalidMarketStatus serves as the marker for an order not yet recorded

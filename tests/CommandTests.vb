@@ -43,9 +43,9 @@ Public Class CommandTests
 
     <Fact>
     Public Sub Marketplace_statuses_are_read_per_marketplace()
-        Assert.Equal(defs.StatusEnum.WaitingShipping, cStatusMgr.GetSatus("new", defs.MarketEnum.PriceMinister))
-        Assert.Equal(defs.StatusEnum.InvalidMarketStatus, cStatusMgr.GetSatus("new", defs.MarketEnum.Amazon))
-        Assert.Equal(defs.StatusEnum.InvalidMarketId, cStatusMgr.GetSatus("new", defs.MarketEnum.eBay))
+        Assert.Equal(defs.StatusEnum.WaitingShipping, cStatusMgr.GetStatus("new", defs.MarketEnum.PriceMinister))
+        Assert.Equal(defs.StatusEnum.InvalidMarketStatus, cStatusMgr.GetStatus("new", defs.MarketEnum.Amazon))
+        Assert.Equal(defs.StatusEnum.InvalidMarketId, cStatusMgr.GetStatus("new", defs.MarketEnum.eBay))
         Assert.Null(defs.GetMarketInfo("zalando"))
     End Sub
 
