@@ -12,8 +12,8 @@ Public Class frmLengowCmd
 
 
     ''' <summary>
-    ''' Column order must match colDef and the literal indexes used in FillGrid: 0 selection, 1
-    ''' ticket id, 2 date, 3 status name, 4 market status text, 5 marketplace, 6 order id, 7 amount.
+    ''' Column order must match colDef: 0 selection, 1 ticket id, 2 date, 3 status name, 4 market
+    ''' status text, 5 marketplace, 6 order id, 7 amount.
     ''' </summary>
     Private myColList As New List(Of cGridColDesc)(New cGridColDesc() _
                             {New cGridColDesc("Sel", cGridColDesc.gridColType.boolean, 4),
@@ -65,27 +65,27 @@ Public Class frmLengowCmd
                         Where t Is Nothing OrElse (t.Caisse.date >= ucDatesN.StartDate And t.Caisse.date <= ucDatesN.EndDate) _
                         Select ti, t
 
-            ' Status 3 is the same "to deliver" state that GenerateDeliveryOrder picks up.
+            ' LivraisonProgramme is the same "to deliver" state that GenerateDeliveryOrder picks up.
             If chkToDeliver.Checked Then
                 query = From r In query
-                        Where r.ti.status = 3
+                        Where r.ti.status = extLengowProcess.defs.StatusEnum.LivraisonProgramme
             End If
 
             query = From f In query
                     Order By f.ti.marketplace
 
-            ' Cells are filled by literal index, so Item(3) holds the internal status name and
-            ' Item(4) the raw market status string.
+            ' The status column holds the internal status name and statusStr the raw market status
+            ' string.
             For Each r In query
                 Dim row As Row = fgResult.Rows.Add()
-                row.Item(0) = False
-                row.Item(1) = r.ti.idTicket
-                row.Item(6) = r.ti.cmdId
-                row.Item(2) = r.t?.Caisse.date
-                row.Item(5) = extLengowProcess.defs.Markets(CType(r.ti.marketplace, extLengowProcess.defs.MarketEnum)).marketName
-                row.Item(7) = r.t?.montant
-                row.Item(3) = (CType(r.ti.status, extLengowProcess.defs.StatusEnum)).ToString
-                row.Item(4) = r.ti.statusStr
+                row.Item(colDef.selection) = False
+                row.Item(colDef.id) = r.ti.idTicket
+                row.Item(colDef.cmdId) = r.ti.cmdId
+                row.Item(colDef.dateTicket) = r.t?.Caisse.date
+                row.Item(colDef.marketplace) = extLengowProcess.defs.Markets(CType(r.ti.marketplace, extLengowProcess.defs.MarketEnum)).marketName
+                row.Item(colDef.montant) = r.t?.montant
+                row.Item(colDef.status) = (CType(r.ti.status, extLengowProcess.defs.StatusEnum)).ToString
+                row.Item(colDef.statusStr) = r.ti.statusStr
             Next
 
             ' Count() sends a separate COUNT query to the database rather than counting the rows
@@ -101,7 +101,7 @@ Public Class frmLengowCmd
             ' order in the period goes into the file.
             Dim query = From ti In ctx.MS_TicketCmdInfos Join t In ctx.Tickets On ti.idTicket Equals t.id
                         Where t.Caisse.date >= ucDatesN.StartDate And t.Caisse.date <= ucDatesN.EndDate _
-                            And ti.status = 3 _
+                            And ti.status = extLengowProcess.defs.StatusEnum.LivraisonProgramme _
                         Order By ti.cmdId
 
             Using msg As New frmExtendedMessage
@@ -121,7 +121,7 @@ Public Class frmLengowCmd
                     msg.AddLine()
                     ' Moving to 6 stops the order from being listed again on the next run.
                     ' CancelSelectedShipment only accepts orders in this state.
-                    cmd.ti.status = 6
+                    cmd.ti.status = extLengowProcess.defs.StatusEnum.LivraisonPreparee
                 Next
 
                 ' The file name is stamped to the second, so two runs within the same second
@@ -144,12 +144,12 @@ Public Class frmLengowCmd
             Using ctx As New dcLengowDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
 
                 For r As Integer = Me.firstDataRow To Me.lastDataRow
-                    If CType(fgResult.Item(r, 0), Boolean) Then
+                    If CType(fgResult.Item(r, colDef.selection), Boolean) Then
 
                         Dim l_cmdId = CType(fgResult.Item(r, colDef.cmdId), String)
                         Dim f = ctx.MS_TicketCmdInfos.FirstOrDefault(Function(ti) ti.cmdId = l_cmdId)
 
-                        If f.status = 6 Then
+                        If f.status = extLengowProcess.defs.StatusEnum.LivraisonPreparee Then
                             If cStatusMgr.ChangeInternalStatus(l_cmdId, extLengowProcess.defs.StatusEnum.DeliveryCanceled, Nothing) Then
                                 msg.AddLineFormat("   Mise à jour du statut Syvoza de la commande {0}: {1}", f.cmdId, CInt(extLengowProcess.defs.StatusEnum.DeliveryCanceled))
                             Else
@@ -160,12 +160,12 @@ Public Class frmLengowCmd
                             End If
 
                             Dim t = f.Ticket
-                            ' Bit 2 of optionTicket marks a cancelled ticket. An already flagged
-                            ' ticket does not have its stock put back a second time.
-                            If (t.optionTicket And 2) <> 0 Then
+                            ' FDOC_ANNULE in optionTicket marks a cancelled ticket. An already
+                            ' flagged ticket does not have its stock put back a second time.
+                            If (t.optionTicket And Syvoza.slBase.extDefs.cTicketBase.FDOC_ANNULE) <> 0 Then
                                 msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Le ticket est déjà annulé dans le système pour la commande {0}", f.cmdId)
                             Else
-                                t.optionTicket = t.optionTicket Or 2
+                                t.optionTicket = t.optionTicket Or Syvoza.slBase.extDefs.cTicketBase.FDOC_ANNULE
 
                                 Try
                                     ' This call runs right away, before SubmitChanges. On a failure
@@ -174,7 +174,7 @@ Public Class frmLengowCmd
                                     ctx.UpdateStockFromTicket(t.id, True, 0)
                                 Catch ex As Exception
                                     msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Les stocks ne sont pas à jour pour la commande {0}: {1}", f.cmdId, ex.Message)
-                                    t.optionTicket = t.optionTicket And Not 2
+                                    t.optionTicket = t.optionTicket And Not Syvoza.slBase.extDefs.cTicketBase.FDOC_ANNULE
                                     cStatusMgr.ChangeInternalStatus(l_cmdId, extLengowProcess.defs.StatusEnum.LivraisonPreparee, Nothing)
                                 End Try
                             End If
@@ -203,21 +203,21 @@ Public Class frmLengowCmd
             Using ctx As New dcLengowDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
 
                 For row As Integer = Me.firstDataRow To Me.lastDataRow
-                    If CType(fgResult.Item(row, 0), Boolean) Then
+                    If CType(fgResult.Item(row, colDef.selection), Boolean) Then
 
                         Dim l_cmdId = CType(fgResult.Item(row, colDef.cmdId), String)
                         Dim f = ctx.MS_TicketCmdInfos.FirstOrDefault(Function(ti) ti.cmdId = l_cmdId)
 
                         ' Only orders in status 7 can be refunded.
-                        If f.status = 7 Then
+                        If f.status = extLengowProcess.defs.StatusEnum.ExpeditionConfirmee Then
                             ' Status 11 is set before ChangeMarketStatus receives the record, which
                             ' sends the refund for it. It goes back to 7 when that call fails.
-                            f.status = 11
+                            f.status = extLengowProcess.defs.StatusEnum.RemboursementDemande
                             If cStatusMgr.ChangeMarketStatus(f, message) Then
                                 msg.AddLineFormat("   Mise à jour du statut Lengow de la commande {0}: {1}", f.cmdId, message)
                             Else
                                 msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   Erreur de mise à jour du statut Lengow de la commande {0}: {1}", f.cmdId, message)
-                                f.status = 7
+                                f.status = extLengowProcess.defs.StatusEnum.ExpeditionConfirmee
                             End If
                         Else
                             msg.AddLineFormat(frmExtendedMessage.MessageLevel.Failure, "   La commande {0} a le statut {1} et ne peut être remboursée.", f.cmdId, f.status.ToString)
@@ -241,7 +241,7 @@ Public Class frmLengowCmd
             Using ctx As New dcLengowDataContext(Syvoza.slConnect.defs.gDBConfigMgr.cxString)
 
                 For row As Integer = Me.firstDataRow To Me.lastDataRow
-                    If CType(fgResult.Item(row, 0), Boolean) Then
+                    If CType(fgResult.Item(row, colDef.selection), Boolean) Then
 
                         Dim l_cmdId = CType(fgResult.Item(row, colDef.cmdId), String)
                         Dim f = ctx.MS_TicketCmdInfos.FirstOrDefault(Function(ti) ti.cmdId = l_cmdId)

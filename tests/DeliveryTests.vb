@@ -35,7 +35,7 @@ Public Class DeliveryTests
             Click(frm.btSearch)
             listed = frm.lastDataRow - frm.firstDataRow + 1
             For r As Integer = frm.firstDataRow To frm.lastDataRow
-                frm.fgResult(r, 0) = ticked.Contains(CStr(frm.fgResult(r, frmLengowCmd.colDef.cmdId)))
+                frm.fgResult(r, frmLengowCmd.colDef.selection) = ticked.Contains(CStr(frm.fgResult(r, frmLengowCmd.colDef.cmdId)))
             Next
             If button Is Nothing Then Return Nothing
             Return Answering(Sub() Click(button(frm)))
