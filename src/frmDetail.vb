@@ -98,8 +98,7 @@ Public Class frmDetail
     ''' </summary>
     Private Shared Function HasMatieres() As Boolean
         Using dc As New extLengowProcess.dcLengowDataContext(slConnect.defs.gDBConfigMgr.cxString)
-            Dim matieres As Integer = (From ti In dc.MS_Matieres).Count
-            Return matieres <> 0
+            Return (From m In dc.MS_Matieres).Count <> 0
         End Using
     End Function
    
