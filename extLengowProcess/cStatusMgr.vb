@@ -1,5 +1,3 @@
-Imports System.Net
-
 ''' <summary>
 ''' Translates the marketplaces' statuses into internal ones, keeps the internal status of the
 ''' orders and sends each order's action to the Lengow service.

@@ -1,6 +1,3 @@
-Imports System.Configuration
-Imports System.Globalization
-
 ''' <summary>
 ''' The module's shared data: its connection string, its options and the marketplaces it knows.
 ''' </summary>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Copies a sequence of T into a DataTable: one column per public property and field of T.
 ''' </summary>

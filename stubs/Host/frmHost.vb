@@ -1,9 +1,6 @@
 ' Stand-in for the host program: it does the host's part for the module, no more. It sets the
 ' connection, makes a new database from the schema scripts when there is none, starts the module,
 ' shows the buttons of its menu and calls the Sub that a button names.
-Imports System.Reflection
-Imports Mono.Data.Sqlite
-Imports Syvoza.slBase.extDefs
 
 Public Class frmHost
     Inherits Form

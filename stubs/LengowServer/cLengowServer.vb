@@ -3,7 +3,6 @@
 ' changing that order's status in the file.
 '   GET /{start yyyy-MM-dd}/{end yyyy-MM-dd}/{idFlux}/orders/commands/
 '   GET /{idFlux}/{marketplace}/{order id}/{accept|refuse|ship|cancel|refund}/[?tracking=...]
-Imports System.Net
 
 Public Class cLengowServer
     Private Shared ReadOnly actionStatus As New Dictionary(Of String, String) From {

@@ -2,7 +2,6 @@
 ' whose data source ends in .sdf for SQL Server CE and asks DbProviderFactories for the invariant
 ' System.Data.SqlServerCe.3.5. These classes hand everything on to SQLite (Mono.Data.Sqlite), with
 ' the rewrites that SQLite needs of the SQL that LINQ to SQL writes.
-Imports System.Text.RegularExpressions
 
 Public NotInheritable Class SqlCeProviderFactory
     Inherits DbProviderFactory

@@ -1,7 +1,5 @@
 ' Stand-in for the host's libraries (Syvoza.slBaseGrid): the search form whose search button fills
 ' the result grid through FillGrid.
-Imports C1.Win.C1FlexGrid
-Imports Syvoza.slCommun
 
 Namespace slBaseGrid
     Public Class frmBaseRech

@@ -1,6 +1,4 @@
 ' Stand-in for the host's libraries (Syvoza.slConnect): the connection to the shop's database.
-Imports System.Configuration
-Imports System.Data.Common
 
 Namespace slConnect
     Public Module defs
